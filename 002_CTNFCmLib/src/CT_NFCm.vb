@@ -16,4 +16,6 @@ Public Class CT_NFCm
     Declare Auto Function iso15693_Inventory Lib "CT-NFCk.dll" (ByRef Ctx As Ctx, ByVal Inventory() As T15693Inventory) As Integer
     Declare Auto Function iso15693_Rd Lib "CT-NFCk.dll" (ByRef Ctx As Ctx, ByVal Addr As Byte, ByVal buff() As Byte, ByVal UID_idx As Byte) As Integer
     Declare Auto Function iso15693_Wr Lib "CT-NFCk.dll" (ByRef Ctx As Ctx, ByVal param() As T15693RdWr) As Integer
+    Declare Auto Function mifareS50_Rd Lib "CT-NFCk.dll" (ByRef Ctx As Ctx, ByRef param As MifareS50RdWr, ByVal buff() As Byte) As Integer
+    Declare Auto Function mifareS50_Wr Lib "CT-NFCk.dll" (ByRef Ctx As Ctx, ByRef param As MifareS50RdWr, ByVal buff() As Byte) As Integer
 End Class

@@ -20,10 +20,17 @@ Namespace ParaDataStructure
         MAX_SZ = 512
     End Enum
     Public Enum StatusCode As Integer
-        OperationSuccess = 0
+        Success = 0
         SupportedProtocol_ISO14443A_MIFARE_ISO15693 = &H7
         PortFileNotFound = &H9
         OperationFail = &HD
+    End Enum
+    Public Enum MifareClassic_KeyType As Byte
+        A
+        B
+    End Enum
+    Public Enum MifareClassic1K_BlockIndex As Byte
+        Block1 = 1
     End Enum
     Public Enum TagOption As Integer
         SingleCard
@@ -73,5 +80,13 @@ Namespace ParaDataStructure
         <MarshalAs(UnmanagedType.ByValArray, SizeConst:=4)>
         Public output() As Byte
         Public Tag_Option As Byte
+    End Structure
+    Public Structure MifareS50RdWr
+        <MarshalAs(UnmanagedType.ByValArray, SizeConst:=(Define.MAX_SZ \ 51))>
+        Public CardID() As Byte
+        Public KeyType As MifareClassic_KeyType
+        Public Index As MifareClassic1K_BlockIndex
+        <MarshalAs(UnmanagedType.ByValArray, SizeConst:=6)>
+        Public Key() As Byte
     End Structure
 End Namespace
