@@ -41,12 +41,6 @@ typedef struct {
 } T14443aRequest;
 
 typedef struct {
-    unsigned char CardID[ID_SZ];
-    unsigned char CardIDLength;
-    unsigned char CardDSF;
-} T15693Inventory;
-
-typedef struct {
     unsigned char UID[ID_SZ];
     unsigned char Start;
     unsigned char Blocks;
@@ -147,6 +141,14 @@ static int transfer(Card *c, int off, unsigned char *buf, int n, int write)
     return SUCCESS;
 }
 
+/* The card's UID into ctx, where the later calls read it. */
+static void put_uid(Ctx *ctx, const Card *c)
+{
+    memset(ctx->UID, 0, MAX_SZ);
+    memcpy(ctx->UID, c->uid, c->uid_len);
+    ctx->CardIDLength = c->uid_len;
+}
+
 int connect_Dev(Ctx *ctx, const char *port_name, unsigned char baudrate)
 {
     (void)baudrate;
@@ -193,10 +195,8 @@ int iso14443a_Request(Ctx *ctx, T14443aRequest *request)
     request->CardClassATQA[1] = c->type == MIFARE_1K ? 0x04 : 0x44;
     request->CardClassType = (unsigned char)c->type;
 
-    memset(ctx->UID, 0, MAX_SZ);
-    memcpy(ctx->UID, c->uid, c->uid_len);
+    put_uid(ctx, c);
     memcpy(ctx->ATQA, request->CardClassATQA, 2);
-    ctx->CardIDLength = c->uid_len;
     ctx->CardType = c->type;
     ctx->CardClassSAK = request->CardClassSAK;
     return SUCCESS;
@@ -224,22 +224,17 @@ int mifare_Wr(Ctx *ctx, unsigned char addr, unsigned char *buff)
     return transfer(selected_ultralight(ctx), addr * 4, buff, 4, 1);
 }
 
-int iso15693_Inventory(Ctx *ctx, T15693Inventory *inventory)
+/* Form1 reads the tags from ctx, so the inventory array is left as it is. */
+int iso15693_Inventory(Ctx *ctx, void *inventory)
 {
     int n = 0;
+    (void)inventory;
     if (!connected(ctx))
         return OPERATION_FAIL;
-    for (Card *c; (c = tag(n)) != NULL; n++) {
-        /* Form1 passes 64 entries. */
-        if (n < 64) {
-            memset(&inventory[n], 0, sizeof *inventory);
-            memcpy(inventory[n].CardID, c->uid, c->uid_len);
-            inventory[n].CardIDLength = c->uid_len;
-        }
-        memset(ctx->UID, 0, MAX_SZ);
-        memcpy(ctx->UID, c->uid, c->uid_len);
-        ctx->CardIDLength = c->uid_len;
-    }
+    while (tag(n))
+        n++;
+    if (n > 0)
+        put_uid(ctx, tag(n - 1));
     ctx->tag_cnt = (unsigned char)n;
     ctx->CardType = ISO15693;
     return n;
