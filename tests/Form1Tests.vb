@@ -75,6 +75,19 @@ Public Class Form1Tests
     End Sub
 
     <Fact>
+    Public Sub ConnectsOnATypedPortAndFailsWithNone()
+        Connect()
+        Click("btn_Disconnect")
+        Dim ports = CType(form.Controls.Find("cmb_ComPort", True)(0), ComboBox)
+        Dim port = ports.Text
+        ports.SelectedIndex = -1
+        ports.Text = ""
+        Assert.Contains("StatusCode:9(PortFileNotFound)", Click("btn_Connect"))
+        ports.Text = port
+        Assert.Contains("StatusCode:0(Success)", Click("btn_Connect"))
+    End Sub
+
+    <Fact>
     Public Sub GetsTheVersion()
         Connect()
         Assert.Contains("StatusCode:0(Success) , Ver:NFC stand-in 1.0", Click("btn_Get_Version"))

@@ -28,9 +28,8 @@ Public Class Form1
         cmb_ComPort.Items.AddRange(System.IO.Ports.SerialPort.GetPortNames())
     End Sub
     Private Sub btn_Connect_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_Connect.Click
-        ' A port must be chosen first. With no selection, SelectedItem is Nothing and this handler
-        ' has no Try.
-        Status = CT_NFCm_Lib.CT_NFCm.connect_Dev(Ctx, cmb_ComPort.SelectedItem.ToString, 0)
+        ' The port is the one chosen from the list or typed in. With none, the driver reports it.
+        Status = CT_NFCm_Lib.CT_NFCm.connect_Dev(Ctx, cmb_ComPort.Text, 0)
         Diagnostics.Debug.Print(String.Format("StatusCode:{0}({1})", CInt(Status), Status.ToString))
     End Sub
     Private Sub btn_Disconnect_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_Disconnect.Click
