@@ -144,7 +144,7 @@ Public Class Form1
             Diagnostics.Debug.Print(ex.ToString)
         End Try
     End Sub
-    Private Sub btn_ISO15693_WeadBlock_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_ISO15693_WriteBlock.Click
+    Private Sub btn_ISO15693_WriteBlock_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_ISO15693_WriteBlock.Click
         Try
             Dim t0 As DateTime = DateTime.Now
             ' The UID buffer is sized to exactly CardIDLength bytes before the copy, so no bytes
