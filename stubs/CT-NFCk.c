@@ -19,7 +19,7 @@ enum { SUCCESS = 0, PORT_FILE_NOT_FOUND = 9, OPERATION_FAIL = 13 };
 enum { MIFARE_1K = 0x10, ULTRALIGHT = 0x40, NTAG213 = 0x20, ISO15693 = 0x01 };
 enum { KEY_A = 0 };
 #define MAX_SZ 512
-#define ID_SZ (MAX_SZ / 51)
+#define ID_SZ 10
 #define MAX_CARDS 64
 
 typedef struct {

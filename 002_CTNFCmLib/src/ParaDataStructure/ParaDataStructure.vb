@@ -52,10 +52,7 @@ Namespace ParaDataStructure
         Public tag_cnt As Byte
     End Structure
     Public Structure T14443aRequest
-        ''' <summary>
-        ''' Integer division: 512 \ 51 gives a fixed 10-byte CardID.
-        ''' </summary>
-        <MarshalAs(UnmanagedType.ByValArray, SizeConst:=(Define.MAX_SZ \ 51))>
+        <MarshalAs(UnmanagedType.ByValArray, SizeConst:=10)>
         Public CardID() As Byte
         Public CardIDLength As Byte
         Public CardClassSAK As Byte
@@ -64,13 +61,13 @@ Namespace ParaDataStructure
         Public CardClassType As CardCalssType
     End Structure
     Public Structure T15693Inventory
-        <MarshalAs(UnmanagedType.ByValArray, SizeConst:=(Define.MAX_SZ \ 51))>
+        <MarshalAs(UnmanagedType.ByValArray, SizeConst:=10)>
         Public CardID() As Byte
         Public CardIDLength As Byte
         Public CardDSF As Byte
     End Structure
     Public Structure T15693RdWr
-        <MarshalAs(UnmanagedType.ByValArray, SizeConst:=(Define.MAX_SZ \ 51))>
+        <MarshalAs(UnmanagedType.ByValArray, SizeConst:=10)>
         Public UID() As Byte
         Public Start As Byte
         Public Blocks As Byte
@@ -82,7 +79,7 @@ Namespace ParaDataStructure
         Public Tag_Option As Byte
     End Structure
     Public Structure MifareS50RdWr
-        <MarshalAs(UnmanagedType.ByValArray, SizeConst:=(Define.MAX_SZ \ 51))>
+        <MarshalAs(UnmanagedType.ByValArray, SizeConst:=10)>
         Public CardID() As Byte
         Public KeyType As MifareClassic_KeyType
         Public Index As MifareClassic1K_BlockIndex
