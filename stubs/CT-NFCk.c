@@ -7,7 +7,7 @@
  * in hex: TYPE a CardCalssType code (10 Mifare 1K, 40 Ultralight, 20 NTAG213, 01 ISO15693), KEYA
  * a Mifare Classic card's key A (FFFFFFFFFFFF where none is given). Card memory is blank at
  * connect and keeps what is written until the next connect. Key B is always FFFFFFFFFFFF.
- * Structures and results are laid out as 002_CTNFCmLib's ParaDataStructure.
+ * Structures and results are laid out as CTNFCmLib's ParaDataStructure.
  */
 #include <fcntl.h>
 #include <stdio.h>
